@@ -63,7 +63,7 @@ Public Class Convert
     Public Shared Function RFID2Long(ByVal RFID As String) As Long
         ' Separators must repeat the same character via \k<IFS>. The reserved and flag block is
         ' optional, so "123 000000000456" is accepted.
-        Dim RFIDRegex As New Regex("^(?<FIRSTCHAR>[\#,L,X,G])?(?<TAGTYPE>[A,F,H,R,W])?((?<IFS>[\,, ,\t,;])(?<RESERVED>\d{4,5})\k<IFS>(?<DATAFLAG>\d\k<IFS>)){0,1}(?<MID>\d{3,4})[\,, ,\t,;]{0,1}(?<EID>\d{12,16})", RegexOptions.ExplicitCapture)
+        Dim RFIDRegex As New Regex("^(?<FIRSTCHAR>[\#,L,X,G])?(?<TAGTYPE>[A,F,H,R,W])?((?<IFS>[\,, ,\t,;])(?<RESERVED>\d{4,5})\k<IFS>(?<DATAFLAG>\d)\k<IFS>){0,1}(?<MID>\d{3,4})[\,, ,\t,;]{0,1}(?<EID>\d{12,16})", RegexOptions.ExplicitCapture)
 
         Dim RFIDCaptures As CaptureCollection
         Dim RFIDGroups As GroupCollection

@@ -958,7 +958,7 @@ nextPort:
                 'Consider checking for bluetooth devices
                 Dim cfg As Sys_Config = New Sys_Config()
                 With cfg
-                    If File.Exists(.Path()) Then
+                    If File.Exists(.Path) Then
                         .readConfig()
                         With .ConfigRow
                             If IsNothing(reader) AndAlso .BTReader Then

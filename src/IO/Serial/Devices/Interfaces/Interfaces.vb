@@ -34,6 +34,7 @@ Namespace IO.Serial.Devices.Interfaces
             datalogger = 4
             file = 5
             unknown = 6
+            remote = 7
         End Enum
         ''' <summary>
         ''' The values are explicit and not in list order: ready is 1 and off is 2. Keep each number
@@ -43,6 +44,7 @@ Namespace IO.Serial.Devices.Interfaces
             unavailable = 0
             off = 2
             ready = 1
+            initialized = 1
             datapolling = 9
             datareading = 10
             dataready = 11
