@@ -1156,6 +1156,7 @@ Public Class dsSession
             MyBase.Columns.Add(Me.columnField4SVal)
             Me.columnField5SVal = New Global.System.Data.DataColumn("Field5SVal", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnField5SVal)
+            Me.Constraints.Add(New Global.System.Data.UniqueConstraint("dsSessionKey2", New Global.System.Data.DataColumn() {Me.columnSessionName, Me.columnRFID}, true))
             Me.columnSessionName.AllowDBNull = false
             Me.columnRFID.AllowDBNull = false
             Me.columnn.AllowDBNull = false

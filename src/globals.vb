@@ -287,9 +287,13 @@ Module globals
     End Function
 
     Friend Function getExecutableFolderPath() As String
-        Static _folderPath As String = _
-                System.IO.Path.GetDirectoryName( _
-                System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) + "\"
+        Static _folderPath As String = Nothing
+        If _folderPath Is Nothing Then
+            Dim codeBase As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase
+            ' A desktop or Mono CodeBase is a file: URI, whose local path is the plain one.
+            If codeBase.StartsWith("file:") Then codeBase = New Uri(codeBase).LocalPath
+            _folderPath = System.IO.Path.GetDirectoryName(codeBase) + "\"
+        End If
         Return (_folderPath)
     End Function
 
