@@ -3,11 +3,11 @@ Imports System.Windows.Forms
 
 Public Class FormTests
 
-    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
+    Friend Shared Function Find(Of T As Control)(form As Form, name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
 
-    Private Shared Sub Pump(ms As Integer)
+    Friend Shared Sub Pump(ms As Integer)
         Dim until As Date = Now.AddMilliseconds(ms)
         Do While Now < until
             Application.DoEvents()
@@ -18,8 +18,7 @@ Public Class FormTests
     <Fact>
     Public Sub ConnectFillsTheGridAndDisconnectStopsIt()
         Using devs As New StandIns("reader:3:982 000000000001|982 000000000002|982 000000000003|982 000000000004|982 000000000005|982 000000000006|982 000000000007|982 000000000008", "scale:4:23.5 kg|30.0 kg")
-            Dim form As New dalritix.frmMain()
-            form.Show()
+            Dim form As dalritix.frmMain = devs.NewForm()
             Dim connect As Button = Find(Of Button)(form, "btnConnect")
             Dim grid As DataGridView = Find(Of DataGridView)(form, "grid")
             connect.PerformClick()
@@ -41,7 +40,6 @@ Public Class FormTests
             Assert.Equal(n, grid.Rows.Count)
             Assert.True(n < 8)
             Assert.Contains("Connecting to indicator(s). Please wait...", Find(Of ListBox)(form, "lstStatus").Items.Cast(Of String)())
-            form.Close()
         End Using
     End Sub
 

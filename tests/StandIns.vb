@@ -61,6 +61,17 @@ Public Class StandIns
         Return ind
     End Function
 
+    Private form As dalritix.frmMain
+
+    ''' <summary>
+    ''' A shown main form, closed (disposing its indicators) with the stand-ins.
+    ''' </summary>
+    Public Function NewForm() As dalritix.frmMain
+        form = New dalritix.frmMain()
+        form.Show()
+        Return form
+    End Function
+
     Private Sub Add(list As List(Of String), s As String)
         SyncLock list
             list.Add(s)
@@ -78,6 +89,7 @@ Public Class StandIns
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If form IsNot Nothing AndAlso Not form.IsDisposed Then form.Close()
         If ind IsNot Nothing AndAlso ind.devList IsNot Nothing Then ind.Dispose(True) ' not yet disposed by the test
         For Each pid As String In File.ReadAllLines(Path.Combine(Dir, "devices.pid"))
             Try
