@@ -568,13 +568,14 @@ Public Class XMLTable
 
             ' Get a recordset we can add data to
             rs = GetDS()
+            If rs.Tables.Count = 0 Then rs = GetEmptyDS(Row)
 
             ' Reads the same ImportDir\ClassName.txt name that ExportCSV writes, so both must use
             ' the same class and CSVSeperator.
             Dim sf As New StreamReader(ImportDir & "\" & ClassName & ".txt")
 
             ' Read the header
-            sComma = " "
+            sComma = ""
             sLine = ""
             Dim myFields As Reflection.FieldInfo() = Row.GetType.GetFields
             For cnt = 0 To myFields.Length - 1
@@ -589,13 +590,11 @@ Public Class XMLTable
                 Return False
             End If
 
-            ' Reading stops after the EOF line that ExportCSV writes last.
+            ' Reading stops at the EOF line that ExportCSV writes last.
+            sTemp = sf.ReadLine
             Do Until sTemp = "EOF"
                 ' Read the rows
-                sTemp = sf.ReadLine
                 sArray = Split(sTemp, CSVSeperator)
-                ' The EOF line splits into one element, so a single-element split is let through
-                ' the column count check.
                 If Not myFields.Length = sArray.Length And Not sArray.Length = 1 Then
                     MsgBox("Error wrong number of columns ")
                     Return False
@@ -615,8 +614,9 @@ Public Class XMLTable
                         myFields(cnt).SetValue(Row, sArray(cnt))
                     End If
                 Next
+                DSAddRows(Row, rs.Tables(ClassName))
 
-
+                sTemp = sf.ReadLine
             Loop
 
             ' Tidy up
@@ -697,7 +697,7 @@ Public Class XMLTable
                         ' A null stored value sets the field to Nothing. For a value-type field
                         ' SetValue gives the default, e.g. 0 for Int32 or False for Boolean.
                         If Not rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name) Is System.DBNull.Value Then
-                            myFields(cnt).SetValue(Row, rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name))
+                            myFields(cnt).SetValue(Row, CTypeDynamic(rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name), myFields(cnt).FieldType))
                         Else
                             myFields(cnt).SetValue(Row, Nothing)
                         End If
@@ -749,7 +749,7 @@ Public Class XMLTable
                         ' Every field named in Row must exist as a column in the row, or Item
                         ' throws and the record is not returned.
                         If Not rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name) Is System.DBNull.Value Then
-                            myFields(cnt).SetValue(Row, rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name))
+                            myFields(cnt).SetValue(Row, CTypeDynamic(rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name), myFields(cnt).FieldType))
                         Else
                             myFields(cnt).SetValue(Row, Nothing)
                         End If

@@ -1,0 +1,80 @@
+Imports dalritix.IO.Serial.Devices
+
+Public Class SettingsTests
+
+    Private Shared Function NewConfig(dir As String) As Sys_Config
+        Dim cfg As New Sys_Config(Path.Combine(dir, "config.xml"))
+        With cfg.ConfigRow
+            .Sys_Config_ID = 1
+            .DBDirectory = "/data"
+            .DBFileName = "herd.sdf"
+            .BTReader = True
+            .BTReaderPort = 7
+            .BTScalesPort = 8
+            .AutoTag = True
+        End With
+        Return cfg
+    End Function
+
+    Private Shared Function TempDir() As String
+        Dim d As String = Path.Combine(Path.GetTempPath(), "dalritix-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    <Fact>
+    Public Sub RecordsAreInsertedReadChangedAndDeleted()
+        Dim dir As String = TempDir()
+        Dim cfg As Sys_Config = NewConfig(dir)
+        Assert.True(cfg.InsertRecord())
+
+        Dim again As New Sys_Config(Path.Combine(dir, "config.xml"))
+        Assert.True(again.readConfig())
+        Assert.Equal(7, again.ConfigRow.BTReaderPort)
+        Assert.True(again.ConfigRow.BTReader)
+        Assert.False(again.ConfigRow.BTScales)
+        Assert.Equal("herd.sdf", again.ConfigRow.DBFileName)
+
+        again.ConfigRow.BTReaderPort = 9
+        Assert.True(again.PutRecord())
+        Dim row As Sys_Config.Config_Type = Nothing
+        Assert.True(cfg.GetRecord(row, 1))
+        Assert.Equal(9, row.BTReaderPort)
+        Assert.True(row.AutoTag)
+        Dim found As Sys_Config.Config_Type = Nothing
+        found.BTReaderPort = 9
+        Assert.True(cfg.FindRecord(found))
+        Assert.Equal("/data", found.DBDirectory)
+
+        Assert.True(cfg.DeleteRecord(1))
+        Assert.Equal(0, cfg.GetDS().Tables.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ExportedCsvImportsBackIntoAnEmptiedTable()
+        Dim dir As String = TempDir()
+        Dim cfg As Sys_Config = NewConfig(dir)
+        cfg.InsertRecord()
+        cfg.ConfigRow.Sys_Config_ID = 2
+        cfg.ConfigRow.BTReaderPort = 5
+        cfg.InsertRecord()
+        Assert.Equal(2, cfg.GetDS().Tables("Sys_Config").Rows.Count)
+        Assert.True(cfg.ExportCSV(dir, cfg.ConfigRow))
+        Assert.True(cfg.DeleteAll())
+        Assert.Equal(0, cfg.GetDS().Tables.Count)
+
+        Assert.True(cfg.ImportCSV(dir, cfg.ConfigRow))
+        Dim row As Sys_Config.Config_Type = Nothing
+        Assert.True(cfg.GetRecord(row, 1))
+        Assert.Equal(7, row.BTReaderPort)
+        Assert.True(cfg.readConfig())
+        Assert.Equal(2, cfg.ConfigRow.Sys_Config_ID)
+        Assert.Equal(5, cfg.ConfigRow.BTReaderPort)
+        Assert.Equal("/data", cfg.ConfigRow.DBDirectory)
+
+        Assert.True(cfg.DeleteRecord(2))
+        Assert.True(cfg.Delete(row))
+        Assert.Equal(0, cfg.GetDS().Tables.Count)
+    End Sub
+
+End Class
