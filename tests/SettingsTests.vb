@@ -62,6 +62,7 @@ Public Class SettingsTests
         Assert.True(cfg.ExportCSV(dir, cfg.ConfigRow))
         Assert.True(cfg.DeleteAll())
         Assert.Equal(0, cfg.GetDS().Tables.Count)
+        Assert.False(cfg.readConfig())
 
         Assert.True(cfg.ImportCSV(dir, cfg.ConfigRow))
         Dim row As Sys_Config.Config_Type = Nothing
@@ -75,6 +76,36 @@ Public Class SettingsTests
         Assert.True(cfg.DeleteRecord(2))
         Assert.True(cfg.Delete(row))
         Assert.Equal(0, cfg.GetDS().Tables.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RowsBeforeTheLastAreDeleted()
+        Dim dir As String = TempDir()
+        Dim cfg As Sys_Config = NewConfig(dir)
+        Dim second As Sys_Config.Config_Type = Nothing
+        ' Rows 2 and 3 differ in every value field, as Delete matches on any one field.
+        For id As Integer = 1 To 3
+            With cfg.ConfigRow
+                .Sys_Config_ID = id
+                .BTReaderPort = id
+                .BTScalesPort = id
+                .BTReader = id <> 3
+                .AutoTag = id <> 3
+                .BTScales = id = 3
+                .AutoSIP = id = 3
+                .COMMVerbose = id = 3
+            End With
+            Assert.True(cfg.InsertRecord())
+            If id = 2 Then second = cfg.ConfigRow
+        Next
+        second.DBDirectory = Nothing
+        second.DBFileName = Nothing
+
+        Assert.True(cfg.DeleteRecord(1))
+        Assert.True(cfg.Delete(second))
+        Dim rows As DataRowCollection = cfg.GetDS().Tables("Sys_Config").Rows
+        Assert.Equal(1, rows.Count)
+        Assert.Equal("3", rows(0)("Sys_Config_ID"))
     End Sub
 
 End Class

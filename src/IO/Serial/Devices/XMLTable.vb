@@ -359,7 +359,7 @@ Public Class XMLTable
 
             rs = GetDS()
 
-            For r = 0 To rs.Tables(ClassName).Rows.Count - 1
+            For r = rs.Tables(ClassName).Rows.Count - 1 To 0 Step -1
                 ' Lets figure out if we want to delete the row
                 Ok = False
                 For cnt = 0 To myFields.Length - 1
@@ -434,7 +434,7 @@ Public Class XMLTable
 
             ' Every row with this ID is deleted, not just the first. The file is rewritten even
             ' when nothing matched.
-            For r = 0 To rs.Tables(ClassName).Rows.Count - 1
+            For r = rs.Tables(ClassName).Rows.Count - 1 To 0 Step -1
                 ' Lets figure out if we want to delete the row
                 If ID = CInt(rs.Tables(ClassName).Rows(r).Item(TableIndex())) Then
                     rs.Tables(ClassName).Rows(r).Delete()
@@ -800,7 +800,7 @@ Public Class XMLTable
             If IsNothing(ds) Then Return False
 
             ' No rows left, e.g. after DeleteAll, so Row is left untouched.
-            If ds.Tables(ClassName).Rows.Count = 0 Then Return False
+            If ds.Tables.Count = 0 OrElse ds.Tables(ClassName).Rows.Count = 0 Then Return False
 
             ' Last means last in file order, which is insertion order because InsertRecord always
             ' appends.
