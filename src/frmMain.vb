@@ -68,6 +68,8 @@ Public Class frmMain
             m_indicators.stopPolling()
             btnConnect.Text = MSG_CONNECT
         End If
+        ' Download runs discovery, which must not run beside the poll ticks.
+        btnDownload.Enabled = (btnConnect.Text = MSG_CONNECT)
         btnConnect.Enabled = True
     End Sub
 

@@ -21,8 +21,10 @@ Public Class FormTests
             Dim form As dalritix.frmMain = devs.NewForm()
             Dim connect As Button = Find(Of Button)(form, "btnConnect")
             Dim grid As DataGridView = Find(Of DataGridView)(form, "grid")
+            Dim download As Button = Find(Of Button)(form, "btnDownload")
             connect.PerformClick()
             Assert.Equal("Disconnect", connect.Text)
+            Assert.False(download.Enabled)
             For i As Integer = 1 To 100
                 Pump(100)
                 If grid.Rows.Count >= 2 Then Exit For
@@ -39,6 +41,7 @@ Public Class FormTests
             Pump(1500)
             Assert.Equal(n, grid.Rows.Count)
             Assert.True(n < 8)
+            Assert.True(download.Enabled)
             Assert.Contains("Connecting to indicator(s). Please wait...", Find(Of ListBox)(form, "lstStatus").Items.Cast(Of String)())
         End Using
     End Sub
