@@ -45,6 +45,15 @@ Public Class SettingsTests
         found.BTReaderPort = 9
         Assert.True(cfg.FindRecord(found))
         Assert.Equal("/data", found.DBDirectory)
+        ' Only the file name can match here: every value field differs from the stored row.
+        Dim byName As Sys_Config.Config_Type = Nothing
+        byName.Sys_Config_ID = 5
+        byName.BTScales = True
+        byName.AutoSIP = True
+        byName.COMMVerbose = True
+        byName.DBFileName = "herd.sdf"
+        Assert.True(cfg.FindRecord(byName))
+        Assert.Equal(9, byName.BTReaderPort)
 
         Assert.True(cfg.DeleteRecord(1))
         Assert.Equal(0, cfg.GetDS().Tables.Count)
@@ -76,6 +85,27 @@ Public Class SettingsTests
         Assert.True(cfg.DeleteRecord(2))
         Assert.True(cfg.Delete(row))
         Assert.Equal(0, cfg.GetDS().Tables.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ColumnsThatHeldOnlyNullsAreFilledByName()
+        Dim dir As String = TempDir()
+        Dim cfg As Sys_Config = NewConfig(dir)
+        cfg.ConfigRow.DBDirectory = Nothing
+        Assert.True(cfg.InsertRecord())
+        cfg.ConfigRow.DBDirectory = "/one"
+        Assert.True(cfg.PutRecord())
+        cfg.ConfigRow.Sys_Config_ID = 2
+        cfg.ConfigRow.DBDirectory = "/two"
+        Assert.True(cfg.InsertRecord())
+
+        Dim row As Sys_Config.Config_Type = Nothing
+        Assert.True(cfg.GetRecord(row, 1))
+        Assert.Equal("/one", row.DBDirectory)
+        Assert.True(cfg.GetRecord(row, 2))
+        Assert.Equal("/two", row.DBDirectory)
+        Assert.Equal("herd.sdf", row.DBFileName)
+        Assert.Equal(7, row.BTReaderPort)
     End Sub
 
     <Fact>

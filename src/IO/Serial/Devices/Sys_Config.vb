@@ -89,7 +89,7 @@ Public Class Sys_Config
             defaultSettings(dbname)
             ' Existing rows are cleared first so the new file holds only the default row.
             Me.DeleteAll()
-            Me.InsertRecord()
+            Return Me.InsertRecord()
         Else
             If Me.readConfig() Then
 
@@ -98,14 +98,15 @@ Public Class Sys_Config
                 If Not File.Exists(ConfigRow.DBDirectory & ConfigRow.DBFileName) Then
                     ConfigRow.DBFileName = dbname & ".sdf"
                     ConfigRow.DBDirectory = globals.getAppStorageFolderPath() & "\"
-                    Me.PutRecord()
+                    Return Me.PutRecord()
                 End If
+                Return True
 
             Else
                 ' This runs when no record was read or reading failed. Defaults are inserted
                 ' without clearing existing rows.
                 defaultSettings(dbname)
-                Me.InsertRecord()
+                Return Me.InsertRecord()
             End If
         End If
     End Function

@@ -103,8 +103,7 @@ Public Class XMLTable
             Dim cnt As Integer
             Dim [cType] As String
 
-            ' Columns are added in GetFields order. DSAddRows relies on this order when it fills a
-            ' row by index.
+            ' Columns are added in GetFields order.
             For cnt = 0 To myFields.Length - 1
 
                 [cType] = myFields(cnt).FieldType.ToString
@@ -166,10 +165,10 @@ Public Class XMLTable
 
             For cnt = 0 To myFields.Length - 1
                 If Not myFields(cnt).GetValue(Row) Is Nothing Then
-                    ' Columns are filled by position, not by name, so the table's column order
-                    ' must match Row's field order. A table read back from the file keeps the
-                    ' order found in the XML, which may differ.
-                    dRow.Item(cnt) = myFields(cnt).GetValue(Row)
+                    ' Columns are filled by name, as a table read back from the file keeps the
+                    ' order found in the XML and lacks the columns that held only nulls.
+                    If Not dTable.Columns.Contains(myFields(cnt).Name) Then dTable.Columns.Add(myFields(cnt).Name)
+                    dRow.Item(myFields(cnt).Name) = myFields(cnt).GetValue(Row)
                 End If
             Next
 
@@ -213,13 +212,13 @@ Public Class XMLTable
             End If
 
             ' With no file, this returns a DataSet with no tables, so callers that index
-            ' Tables(ClassName) fail into their own Catch. A read error returns Nothing with no
-            ' message.
+            ' Tables(ClassName) fail into their own Catch. A read error is shown and returns
+            ' Nothing.
             Return myDS
 
         Catch ex As Exception
 
-            'Ignore
+            UnHandledError(ex.ToString, FuncName)
             Return Nothing
 
         End Try
@@ -261,7 +260,7 @@ Public Class XMLTable
                         If ms = "System.String" Then
                             rVal = CStr(myFields(cnt).GetValue(Row))
                             rMs = CStr(ds.Tables(ClassName).Rows(r).Item(myFields(cnt).Name))
-                            If rMs.ToUpper.IndexOf(rVal.ToUpper) > 0 Then
+                            If rMs.ToUpper.IndexOf(rVal.ToUpper) >= 0 Then
                                 Ok = True
                             End If
                         ElseIf ms = "System.DateTime" Then
@@ -370,7 +369,7 @@ Public Class XMLTable
                         If ms = "System.String" Then
                             rval = CStr(myFields(cnt).GetValue(Row))
                             RMS = CStr(rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name))
-                            If RMS.ToUpper.IndexOf(rval.ToUpper) > 0 Then
+                            If RMS.ToUpper.IndexOf(rval.ToUpper) >= 0 Then
                                 Ok = True
                             End If
                         ElseIf ms = "System.DateTime" Then
@@ -473,6 +472,7 @@ Public Class XMLTable
         Dim sLine As String = ""
         Dim cnt As Integer
         Dim sComma As String
+        Dim sw As StreamWriter = Nothing
 
         Try
 
@@ -486,7 +486,7 @@ Public Class XMLTable
 
             ' Create the export file
             Dim fs As New FileStream(ExportDir & "\" & ClassName & ".txt", FileMode.Create)
-            Dim sw As New StreamWriter(fs)
+            sw = New StreamWriter(fs)
 
             ' Write the header
             sComma = ""
@@ -538,6 +538,8 @@ Public Class XMLTable
             UnHandledError(ex.ToString, FuncName, msg)
             Return False
 
+        Finally
+            If Not IsNothing(sw) Then sw.Close()
         End Try
 
     End Function
@@ -555,6 +557,7 @@ Public Class XMLTable
     Public Function ImportCSV(ByVal ImportDir As String, ByRef Row As ValueType) As Boolean
 
         Dim FuncName As String = ClassName & ".ImportCSV"
+        Dim sf As StreamReader = Nothing
 
         Try
 
@@ -572,7 +575,7 @@ Public Class XMLTable
 
             ' Reads the same ImportDir\ClassName.txt name that ExportCSV writes, so both must use
             ' the same class and CSVSeperator.
-            Dim sf As New StreamReader(ImportDir & "\" & ClassName & ".txt")
+            sf = New StreamReader(ImportDir & "\" & ClassName & ".txt")
 
             ' Read the header
             sComma = ""
@@ -632,7 +635,8 @@ Public Class XMLTable
             UnHandledError(ex.ToString, FuncName)
             Return False
 
-
+        Finally
+            If Not IsNothing(sf) Then sf.Close()
         End Try
 
     End Function
@@ -669,7 +673,7 @@ Public Class XMLTable
                         If ms = "System.String" Then
                             rVal = CStr(myFields(cnt).GetValue(Row))
                             rMs = CStr(rs.Tables(ClassName).Rows(r).Item(myFields(cnt).Name))
-                            If rMs.ToUpper.IndexOf(rVal.ToUpper) > 0 Then
+                            If rMs.ToUpper.IndexOf(rVal.ToUpper) >= 0 Then
                                 Ok = True
                             End If
                         ElseIf ms = "System.DateTime" Then
@@ -870,7 +874,9 @@ Public Class XMLTable
                 If Ok Then
                     ' We have found a match so update
                     For cnt = 0 To Myfields.Length - 1
-                        If Not rs.Tables(ClassName).Rows(r).Item(Myfields(cnt).Name) Is System.DBNull.Value Then
+                        ' A column that held only nulls is missing after reload.
+                        If Not rs.Tables(ClassName).Columns.Contains(Myfields(cnt).Name) Then rs.Tables(ClassName).Columns.Add(Myfields(cnt).Name)
+                        If Not Myfields(cnt).GetValue(Row) Is Nothing Then
                             rs.Tables(ClassName).Rows(r).Item(Myfields(cnt).Name) = Myfields(cnt).GetValue(Row)
                         Else
                             rs.Tables(ClassName).Rows(r).Item(Myfields(cnt).Name) = DBNull.Value
