@@ -151,10 +151,10 @@ Public Class ReaderThread
     Public Sub kill()
         If Not isThreadAlive() Then Exit Sub
         endLoop = True
-        ' Join has no timeout. It returns only after the loop sees endLoop, which is checked after
-        ' the next comm event.
-        m_ThreadObj.Join() 'blocking call
-        If Not IsNothing(m_EndLoopMutex) Then m_EndLoopMutex.Close()
+        ' Clearing the mask ends a pending WaitCommEvent, so the loop sees endLoop without waiting
+        ' for the next comm event. The mutex is closed only once the thread has ended.
+        SetCommMask(m_hRS, 0)
+        If m_ThreadObj.Join(100) AndAlso Not IsNothing(m_EndLoopMutex) Then m_EndLoopMutex.Close()
         SetTimeout()
     End Sub
 
@@ -203,7 +203,7 @@ Public Class ReaderThread
         ' TxBufferEmpty.
         SetCommMask(m_hRS, &H1FB)
 
-        ' endLoop is only checked between events, so a stop request waits for the next event.
+        ' endLoop is only checked between events; kill clears the mask to end a pending wait.
         While (m_hRS <> -1 And (Me.endLoop = False))
 
             ' Blocks until one of the masked events occurs. A nonzero result means success.

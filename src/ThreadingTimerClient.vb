@@ -55,7 +55,8 @@ Public Class ThreadingTimerClient
             MsgBox("Timer CallBack function has not been set", MsgBoxStyle.Critical, Me.GetType.Name & ": DEBUG")
         End If
         ' A due time of 0 fires the first callback at once, then every m_interval ms, e.g. 450 ms
-        ' by default.
+        ' by default. A timer already running is stopped first.
+        [Stop]()
         m_Timer = New Timer(tmrCallback, Nothing, 0, m_interval)
     End Sub
 

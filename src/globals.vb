@@ -87,7 +87,7 @@ Module globals
     ''' </summary>
     Public Const REGEX_VID_PATTERN As String = "^(?<VID>\w([ \w]{0,14}\w)?)$"
     Public Const REGEX_NID_PATTERN As String = "^(?<NID>\d{4,16})$"
-    Public Const REGEX_POSITIVE_REAL_NUMBER_PATTERN As String = "^(\d*\.\d+)|(\d+)$"
+    Public Const REGEX_POSITIVE_REAL_NUMBER_PATTERN As String = "^((\d*\.\d+)|(\d+))$"
     ''' <summary>
     ''' Unanchored, so it picks the first number out of a longer reply. For example, "W: -12.5kg"
     ''' gives WEIGHT "-12.5".
@@ -110,7 +110,7 @@ Module globals
 
     ''' <summary>
     ''' Returns True when the native call returns nonzero. If pi is Nothing, a local ProcessInfo
-    ''' receives the handles and the caller never sees them.
+    ''' receives the handles and they are closed here.
     ''' </summary>
     Public Function CreateProcess(ByVal ExeName As String, ByVal CmdLine As String, ByVal pi As ProcessInfo) As Boolean
 
@@ -118,6 +118,7 @@ Module globals
         Dim Rtn As Integer
         Dim Cnt As Int32 = 0
         Dim startupInfo As [Byte]()
+        Dim ownHandles As Boolean = pi Is Nothing
         If pi Is Nothing Then pi = New ProcessInfo()
         ' An upper bound of 128 gives a zeroed 129-byte startup block.
         startupInfo = New [Byte](128) {}
@@ -127,6 +128,7 @@ Module globals
         If 0 = Rtn Then
             Return False
         End If
+        If ownHandles Then CloseHandle(pi.hProcess) : CloseHandle(pi.hThread)
         Return True
     End Function
 
@@ -262,7 +264,7 @@ Module globals
         CSIDL_PERSONAL = &H5
         CSIDL_FAVORITES_GRYPHON = &H6
         CSIDL_STARTUP = &H7
-        CSIDL_DRIVES = &HB
+        CSIDL_DRIVES = &H11
         CSIDL_APPDATA = &H1A
     End Enum
 
@@ -358,8 +360,9 @@ Module globals
             If Not IsNothing(strCardName) Then
                 m = rgxCardTypes.Match(strCardName)
                 If m.Success Then
-                    ' The first matching profile wins, whatever folder it names.
+                    ' The first matching profile wins; one with no Folder value gives no card.
                     sdFolder = "\" & StorageEntryKey.GetValue("Folder")
+                    If sdFolder = "\" Then sdFolder = ""
                     StorageEntryKey.Close()
                     Exit For
                 End If

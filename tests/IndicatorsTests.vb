@@ -1,4 +1,5 @@
 Imports System.Threading
+Imports System.Globalization
 Imports dalritix.IO.Serial
 Imports dalritix.IO.Serial.Devices
 
@@ -29,9 +30,15 @@ Public Class IndicatorsTests
     Public Sub PollsStoreTagsWithTheLastWeight()
         Using devs As New StandIns("reader:3:982 000000000001|982 000000000002|982 000000000001", "scale:4:23.5 kg|30.0 kg|41.5 kg")
             Dim ind = devs.NewIndicators()
-            Assert.True(ind.startPolling())
-            Assert.True(devs.WaitForData(6))
-            ind.stopPolling()
+            ' Weights come with a dot whatever the culture, here one with a decimal comma.
+            CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("de-DE")
+            Try
+                Assert.True(ind.startPolling())
+                Assert.True(devs.WaitForData(6))
+                ind.stopPolling()
+            Finally
+                CultureInfo.DefaultThreadCurrentCulture = Nothing
+            End Try
             Assert.Equal(New String() {
                 "1|982 000000000001|-9999|", "1|982 000000000001|23.5|kg",
                 "2|982 000000000002|23.5|kg", "2|982 000000000002|30|kg",
@@ -82,10 +89,30 @@ Public Class IndicatorsTests
                 Assert.Equal(7, ind.reader.Port)
                 Assert.Equal(4, ind.scales.Port)
                 Assert.Contains("Found: Port7: Bluetooth Reader", devs.Status)
+
+                ' With no serial ports the registry has no SERIALCOMM key; the config is still read.
+                ind.Dispose(True)
+                Directory.Delete(Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "LocalMachine", "hardware", "devicemap", "serialcomm"), True)
+                Dim again = devs.NewIndicators()
+                Assert.True(again.startPolling())
+                Assert.Equal(7, again.reader.Port)
             Finally
                 File.Delete(config)
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TimerStartedTwiceStopsWithOneStop()
+        Dim ticks As Integer = 0
+        Dim timer As New dalritix.ThreadingTimerClient With {.interval = 50, .tmrCallback = Sub(s) Interlocked.Increment(ticks)}
+        timer.Start()
+        timer.Start()
+        timer.Stop()
+        Thread.Sleep(200)
+        Dim n As Integer = ticks
+        Thread.Sleep(300)
+        Assert.Equal(n, ticks)
     End Sub
 
     <Fact>

@@ -54,7 +54,7 @@ Public Class StandIns
 
     Public Function NewIndicators() As dalritix.IO.Serial.Devices.indicators
         ind = New dalritix.IO.Serial.Devices.indicators(
-            Sub(n, tag, weight, units) Add(Data, n & "|" & tag & "|" & weight & "|" & units),
+            Sub(n, tag, weight, units) Add(Data, n & "|" & tag & "|" & weight.ToString(Globalization.CultureInfo.InvariantCulture) & "|" & units),
             Sub(s) Add(Status, s),
             Sub(b)
             End Sub)

@@ -100,9 +100,9 @@ Public Class Convert
             End If
         Next
 
-        ' This is the same bit layout that Long2RFID unpacks. A string that does not match leaves
-        ' every field at its default, so only bit 63 is set.
-        RFID2Long = (TagType << 63) Or (Reserved << 49) Or DataFlag << 48 Or (MID << 38) Or EID
+        ' This is the same bit layout that Long2RFID unpacks, each field cut to its width. A string
+        ' that does not match leaves every field at its default, so only bit 63 is set.
+        RFID2Long = (TagType << 63) Or ((Reserved And &H3FFFL) << 49) Or (DataFlag And 1L) << 48 Or ((MID And &H3FFL) << 38) Or (EID And &H3FFFFFFFFFL)
 
     End Function
 

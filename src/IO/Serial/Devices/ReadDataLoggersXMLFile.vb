@@ -38,6 +38,7 @@ Namespace IO.Serial.Devices
                     End If
                 End If
             End While
+            reader.Close()
 
             s = tmps
             Return IndicatorListString

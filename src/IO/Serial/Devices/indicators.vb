@@ -550,6 +550,8 @@ Namespace IO.Serial.Devices
                 Dim dm_sc As RegistryKey = _
                 Registry.LocalMachine.OpenSubKey( _
                 "HARDWARE\DEVICEMAP\SERIALCOMM")
+                ' The key is absent while a machine has no serial ports.
+                If IsNothing(dm_sc) Then Exit Sub
                 Dim rv() As String = dm_sc.GetValueNames()
                 For i As Integer = 0 To rv.Length - 1
                     s1 = rv(i)
@@ -753,7 +755,7 @@ Namespace IO.Serial.Devices
             Dim dev As device = port.driver
 
             'check for bluetooth devices and do not attempt to open or write to them.
-            If -1 = dev.stringtype.IndexOf("bluetooth") Then
+            If -1 = dev.stringtype.ToLower.IndexOf("bluetooth") Then
                 Try
 
                     dev.portName = "COM" & port.Port.ToString()
@@ -891,6 +893,7 @@ Namespace IO.Serial.Devices
                                 If Not 1 = dev_init(ports(i), True) Then
                                     'If no device is attached to the port,
                                     'remove any references to the driver object for this commport:
+                                    If .driver.isOpen Then .driver.Close()
                                     .driver.state = IDevice.eState.off
                                     .driver = Nothing
                                     bPortInitialzed = True
@@ -1329,9 +1332,8 @@ devicesFound:
                         If t = "WGHT" _
                         OrElse t = "WEIGHT" _
                         OrElse t = "WT" Then
-                            ' The captured text converts implicitly to Single using the current
-                            ' culture.
-                            weight = cc(cc.Count - 1).Value
+                            ' Devices send a dot as the decimal separator, whatever the culture.
+                            weight = Single.Parse(cc(cc.Count - 1).Value, Globalization.CultureInfo.InvariantCulture)
                         ElseIf t = "UNITS" OrElse _
                                t = "UNIT" Then
                             units = cc(cc.Count - 1).ToString()
