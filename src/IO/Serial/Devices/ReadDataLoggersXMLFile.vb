@@ -61,14 +61,14 @@ Namespace IO.Serial.Devices
                 reader = New XmlTextReader(args)
                 reader.XmlResolver = Nothing
             Catch ex As Exception
-                globals.errormsg("Failed to read the file " & args & vbCrLf & ex.Message)
+                globals.errormsg(MSG_FILE_READ_ERR & args & vbCrLf & ex.Message)
             Finally
                 Try
                     ' If parsing throws partway, devices added before the failure stay in devlist
                     ' while Run stays 0.
                     Run = FormatXml(reader, args, devlist)
                 Catch ex As Exception
-                    globals.errormsg("Failed to process xml stream from " & args & vbCrLf & ex.Message)
+                    globals.errormsg(MSG_XML_STREAM_ERR & args & vbCrLf & ex.Message)
                 Finally
                     Debug.WriteLine("Processing of the file complete.")
                 End Try
@@ -103,9 +103,9 @@ Namespace IO.Serial.Devices
                                 ' The starting pattern "\w[\s\w]{0,}" matches a word character
                                 ' followed by any run of word characters or whitespace. It stays
                                 ' until a regex or pattern element replaces it.
-                                m_newdev = New device(reader.Value.Trim, "\w[\s\w]{0,}")
+                                m_newdev = New device(reader.Value.Trim, REGEX_GENERIC_PATTERN)
                             Catch ex As Exception
-                                globals.errormsg("Error creating new serial port object: " & ex.ToString())
+                                globals.errormsg(MSG_COM_PORT_OBJ_ERR & ex.ToString())
                                 ' Returns 0 even if devices were already added to devlist.
                                 Return 0
                             End Try

@@ -58,7 +58,7 @@ Namespace IO.Serial.Devices
         ''' <summary>
         ''' -9999 marks "no weight yet". Rows recorded without a weight also store it.
         ''' </summary>
-        Private m_lastWeight As Double = -9999
+        Private m_lastWeight As Double = NULL_WEIGHT
         Private m_lastUnits As String = ""
         Private m_lastTagNo As String = ""
 
@@ -103,7 +103,7 @@ Namespace IO.Serial.Devices
 
             ' Indexes 0..255, i.e. COM1..COM256. Each port has its own Try, so one failing Dispose
             ' does not stop the rest.
-            For i As Integer = 0 To 255
+            For i As Integer = 0 To const_MAXPORTS - 1
                 Try
                     If Not IsNothing(ports(i)) Then
                         With ports(i)
@@ -330,7 +330,7 @@ Namespace IO.Serial.Devices
                     Dim n As Integer = scanTable.Count
                     ' Here a duplicate tag leaves the existing row untouched and returns -1,
                     ' unlike the weighted overload. -9999 is stored as the no-weight value.
-                    scanTable.AddSessionRecordRow(sessname, eid, n, -9999, Now, "", "", "", "", "")
+                    scanTable.AddSessionRecordRow(sessname, eid, n, NULL_WEIGHT, Now, "", "", "", "", "")
 
                 Catch ex As Exception
                     'the sample matches another record in the session
@@ -481,7 +481,7 @@ Namespace IO.Serial.Devices
                 End If
             End If
             m_haveDevices = 0
-            m_lastTagNo = "" : m_lastWeight = -9999
+            m_lastTagNo = "" : m_lastWeight = NULL_WEIGHT
             ' reader and scales are cleared so identification can fill them again.
             m_reader = Nothing : m_scales = Nothing
             Dim ret As Boolean = False
@@ -495,7 +495,7 @@ Namespace IO.Serial.Devices
                 'Once we discover attached devices, attempting to identify them:
                 ret = identifyAvailableDevices(m_devlist, ports)
             Catch ex As Exception
-                MsgBox("Error identifying devices:" & ex.Message & vbCrLf & "Please report this error to BRINEVIK Support.", MsgBoxStyle.Critical)
+                MsgBox("Error identifying devices:" & ex.Message & vbCrLf & MSG_BRINEVIK_SUPPORT, MsgBoxStyle.Critical)
             End Try 'end try function
             Return ret
         End Function
@@ -513,7 +513,7 @@ Namespace IO.Serial.Devices
                 devlist = Nothing
             End If
             Try
-                status("Reading device description file. Please wait...")
+                status(MSG_READING_DEVFILE)
                 N = rdr.Run(getIndicatorsDescriptionFileName(), devlist)
                 rdr = Nothing
             Catch ex As Exception
@@ -521,9 +521,9 @@ Namespace IO.Serial.Devices
                 Return False
             End Try
 
-            status(String.Format("Loaded {0} device descriptions.", N))
+            status(String.Format(MSG_READ_DEVFILE, N))
             If N = 0 Or devlist Is Nothing Then
-                MsgBox("Device description file is empty!", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Me.GetType.Name)
+                MsgBox(MSG_EMPTY_DEVFILE, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Me.GetType.Name)
                 Return False
             End If
             Return True
@@ -673,7 +673,7 @@ Namespace IO.Serial.Devices
         ' </summary>
         Private Function findAvailableDevices(ByRef ports() As commport) As Boolean
 
-            status("Scanning serial ports. Please wait...")
+            status(MSG_SCANNING_PORTS)
 
             Dim bAvailable As Boolean = False
             Dim i As Integer
@@ -729,7 +729,7 @@ Namespace IO.Serial.Devices
                                     bAvailable = True
                                     'Use this to prevent this port from being scanned if open
                                     ports(i).available = True
-                                    ports(i).statestring = " is a serial device."
+                                    ports(i).statestring = MSG_SERIALDEVICE
 
                                     status("Port" & ports(i).Port.ToString() & ": possible device.")
                                 Else
@@ -867,11 +867,11 @@ Namespace IO.Serial.Devices
             If devlist.Count = 0 Then
                 bReload = loadDevDescriptions(devlist)
                 If Not bReload Then
-                    status("Identifying devices. Please wait...")
+                    status(MSG_IDENTIFYING_DEV)
                     Exit Function
                 End If
             Else
-                status("Identifying devices. Please wait...")
+                status(MSG_IDENTIFYING_DEV)
             End If
 
             '--------------------------------------------------------------------
@@ -947,7 +947,7 @@ Namespace IO.Serial.Devices
                                     End If
                                     .driver = Nothing
                                 Next
-                                status("Port" & .Port.ToString() & ":  no device")
+                                status("Port" & .Port.ToString() & ": " & MSG_NODEVICE)
                             End If
                         End With
                     End If
@@ -1027,9 +1027,9 @@ devicesFound:
             With ports(portnum - 1)
                 .bluetooth = True
                 .Port = portnum
-                .statestring = "Bluetooth serial device." & name
+                .statestring = MSG_BTDEVICE & name
                 If .driver Is Nothing Then
-                    .driver = New device(name, "Bluetooth " & name)
+                    .driver = New device(name, MSG_BLUETOOTH & name)
                 End If
                 With .driver
                     .portName = "COM" & portnum.ToString()
@@ -1042,15 +1042,15 @@ devicesFound:
                     ' reported as "123 456789012345". Scales example: "-12.5" or "340 kg" captures
                     ' "-12.5" or "340". There is no units group, so units stay empty.
                     If indicator = IDevice.eDev.reader Then
-                        .pattern = "^*\d?(?<MID>\d{3})[\,,;,\s]?(?<EID>\d{12,16})"
+                        .pattern = REGEX_EID_PATTERN
                     Else
                         'scales:
-                        .pattern = "(?<WEIGHT>(-?\d*\.\d+)|(-?\d+))"
+                        .pattern = REGEX_REAL_NUMBER_PATTERN
                     End If
                     .type = indicator
                     .state = IDevice.eState.ready
-                    .description = "Bluetooth " & name
-                    .stringtype = "Bluetooth serial device."
+                    .description = MSG_BLUETOOTH & name
+                    .stringtype = MSG_BTDEVICE
 
                     ' When Open throws, available is not set here. ApplicationException is dropped
                     ' silently and other errors show a message.
@@ -1059,7 +1059,7 @@ devicesFound:
                         ports(portnum - 1).available = True
                     Catch ex As ApplicationException
                     Catch ex As Exception
-                        MsgBox("Can't connect to Bluetooth device. Select a Bluetooth Serial Device Service first. Then try to connect again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, Me.GetType.Name)
+                        MsgBox(MSG_NO_BLUETOOTH_DEV_SELECTED, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, Me.GetType.Name)
                     End Try
                 End With
             End With
@@ -1081,7 +1081,7 @@ devicesFound:
             If bStop Or haveDevices = 0 Then Exit Sub
 
             'these values persist between polls:
-            Static m_scaledValue As Single = -9999
+            Static m_scaledValue As Single = NULL_WEIGHT
             Static m_scaledUnits As String = ""
             Static m_digitizerValue As String = ""
 
@@ -1145,9 +1145,9 @@ devicesFound:
                                                 Thread.Sleep(.driver.writeRead_Delay)
                                             End If
                                         Catch ex As Exception
-                                            .statestring = "Device error: " & ex.Message
+                                            .statestring = MSG_DEVICE_ERR & ex.Message
                                             .driver.state = IDevice.eState.unavailable
-                                            MsgBox("Use the Bluetooth manager to set up a serial Bluetooth device pairing." & vbCrLf & "Then try again", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly)
+                                            MsgBox(MSG_BLUETOOTH_MGR_WARNING, MsgBoxStyle.Information Or MsgBoxStyle.OkOnly)
                                         End Try
                                     End If
                                 End If
@@ -1155,11 +1155,11 @@ devicesFound:
                                 ' An open or write error is reported, but the read below still
                                 ' runs; its errors are swallowed.
                                 If Not .bluetooth Then
-                                    status("Marking device as unavailable. Use 'Restart' to remove." & vbCrLf & ex.Message)
+                                    status(MSG_MARKING_AS_UNAVAILABLE & ex.Message)
                                 Else
-                                    MsgBox("Use the Bluetooth manager to set up a serial Bluetooth device pairing." & vbCrLf & "Then try again", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly)
+                                    MsgBox(MSG_BLUETOOTH_MGR_WARNING, MsgBoxStyle.Information Or MsgBoxStyle.OkOnly)
                                 End If
-                                .statestring = "Device error: " & ex.Message
+                                .statestring = MSG_DEVICE_ERR & ex.Message
                             End Try
 
                             'if a device is attached:
@@ -1316,7 +1316,7 @@ devicesFound:
             Dim n As Integer = 0
             Dim m As Match = r.Match(s)
             ' -9999 and "" remain when the line has no weight or units group.
-            weight = -9999
+            weight = NULL_WEIGHT
             units = ""
             Dim code As String
             Do While (m.Success)
@@ -1477,7 +1477,7 @@ devicesFound:
                                 ports(nport - 1).Port = nport
                             End If
                             With ports(nport - 1)
-                                .statestring = " is a serial device."
+                                .statestring = MSG_SERIALDEVICE
                                 .available = True
                                 .bluetooth = isNew
                                 .driver = oldDevice
