@@ -1446,7 +1446,7 @@ devicesFound:
 
             Dim line As String = ""
             Dim oldDevice As device
-            Dim isNew As Boolean = False
+            Dim isBluetooth As Boolean = False
             Dim ct As Integer = 0
 
             Dim tReader As StreamReader = Nothing
@@ -1465,7 +1465,7 @@ devicesFound:
                         ' scan.
                         If aPortOK(nport - 1) Then
                             j = tokens(1)
-                            isNew = tokens(2)
+                            isBluetooth = tokens(2)
                             ' The saved index is a position in devList. Reordering the description
                             ' file makes old entries point at other drivers.
                             oldDevice = CType(devList.Item(j), device)
@@ -1479,7 +1479,7 @@ devicesFound:
                             With ports(nport - 1)
                                 .statestring = MSG_SERIALDEVICE
                                 .available = True
-                                .bluetooth = isNew
+                                .bluetooth = isBluetooth
                                 .driver = oldDevice
                                 status("Retrying Port" & nport.ToString() & " -> " & oldDevice.name)
                             End With
