@@ -114,9 +114,7 @@ Module globals
     ''' </summary>
     Public Function CreateProcess(ByVal ExeName As String, ByVal CmdLine As String, ByVal pi As ProcessInfo) As Boolean
 
-        Dim Ret As Integer = -1
         Dim Rtn As Integer
-        Dim Cnt As Int32 = 0
         Dim startupInfo As [Byte]()
         Dim ownHandles As Boolean = pi Is Nothing
         If pi Is Nothing Then pi = New ProcessInfo()

@@ -174,7 +174,7 @@ Namespace IO.Serial.Devices
                         ElseIf tempstr = "databit" Or tempstr = "databits" Then
                             reader.Read()
                             ' Values above 255 make CByte throw, and the parse then stops.
-                            m_newdev.DataBit = CType(CByte(reader.Value), Integer)
+                            m_newdev.DataBit = CByte(reader.Value)
                         ElseIf tempstr = "wr_delay" Or tempstr = "delay" Then
                             reader.Read()
                             m_newdev.writeRead_Delay = CInt(reader.Value)

@@ -38,18 +38,15 @@ Public Class Sys_Config
 
     Public Overloads Function PutRecord() As Boolean
         ' The record is keyed by Sys_Config_ID, which the defaults set to 1.
-        Dim b As Boolean = MyBase.PutRecord(ConfigRow, ConfigRow.Sys_Config_ID)
-        Return b
+        Return MyBase.PutRecord(ConfigRow, ConfigRow.Sys_Config_ID)
     End Function
 
     Public Overloads Function InsertRecord() As Boolean
-        Dim b As Boolean = MyBase.InsertRecord(ConfigRow)
-        Return b
+        Return MyBase.InsertRecord(ConfigRow)
     End Function
 
     Public Overloads Function DeleteAll() As Boolean
-        Dim b As Boolean = MyBase.DeleteAll(ConfigRow)
-        Return b
+        Return MyBase.DeleteAll(ConfigRow)
     End Function
 
     ''' <summary>

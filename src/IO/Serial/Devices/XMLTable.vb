@@ -931,7 +931,6 @@ Public Class XMLTable
             End If
 
             Dim dt As DataTable
-            Dim myFields As Reflection.FieldInfo() = Row.GetType.GetFields
 
             dt = Ds.Tables(ClassName)
 

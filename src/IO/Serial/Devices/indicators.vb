@@ -1085,8 +1085,6 @@ devicesFound:
             Static m_scaledUnits As String = ""
             Static m_digitizerValue As String = ""
 
-            Dim temp As String = m_digitizerValue
-            Dim tempW As Single = m_scaledValue
             ' The reader is polled before the scales. A tag read in the same tick therefore
             ' becomes m_lastTagNo before a weight from that tick is recorded against it.
             pollPorts(m_reader, m_digitizerValue, m_scaledValue, m_scaledUnits)

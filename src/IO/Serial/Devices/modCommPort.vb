@@ -6,9 +6,7 @@ Namespace IO.Serial.Devices
         ''' after returning.
         ''' </summary>
         Friend Function IsPortAvailable(ByVal PortNum As Integer, ByRef commport As Rs232) As Boolean
-            Dim pn As String = "COM" & PortNum.ToString
-
-            commport.portName = pn
+            commport.portName = "COM" & PortNum.ToString
             Return commport.Query()
         End Function
 
